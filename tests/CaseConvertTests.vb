@@ -56,7 +56,7 @@ Public Class CaseConvertTests
         Assert.Equal(1, Main({}))
         Assert.Equal(1, Run(Sample, output, "4"))
         Assert.Equal("", output)
-        Assert.Equal(1, Main({System.IO.Path.Combine(System.IO.Path.GetTempPath(), "no such dir", "x.txt")}))
+        Assert.Equal(1, Main({Path.Combine(Path.GetTempPath(), "no such dir", "x.txt")}))
     End Sub
 
     <Fact>
