@@ -32,6 +32,7 @@ Module Module1
             End If
         Next
 
+        If rep = "" Then Return rep
         Mid(rep, startChar, 1) = UCase(Mid(rep, startChar, 1))
 
         For start = 1 To rep.Length - 1
@@ -91,6 +92,7 @@ Module Module1
 
         Next
 
+        If rep = "" Then Return rep
         Mid(rep, startChar, 1) = LCase(Mid(rep, startChar, 1))
 
         For start = 1 To rep.Length - 1
@@ -142,6 +144,7 @@ Module Module1
 
         Next
 
+        If rep = "" Then Return rep
         ' Each sentence start gets an independent fifty-fifty case choice.
         If Rnd() < 0.5 Then
             Mid(rep, startChar, 1) = LCase(Mid(rep, startChar, 1))

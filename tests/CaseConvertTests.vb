@@ -26,6 +26,8 @@ Public Class CaseConvertTests
         Assert.Equal("Hello world. This is fine? Yes! Ok", output)
         Assert.Equal(0, Run(Sample, output, "1"))
         Assert.Equal("Hello world. This is fine? Yes! Ok", output)
+        Assert.Equal(0, Run("", output, "1"))
+        Assert.Equal("", output)
     End Sub
 
     <Fact>
@@ -33,6 +35,8 @@ Public Class CaseConvertTests
         Dim output As String = Nothing
         Assert.Equal(0, Run(Sample, output, "2"))
         Assert.Equal("hello World. this IS fine? yes! ok", output)
+        Assert.Equal(0, Run("", output, "2"))
+        Assert.Equal("", output)
     End Sub
 
     <Fact>
@@ -48,6 +52,8 @@ Public Class CaseConvertTests
                 Assert.Equal(Sample(i), output(i))
             End If
         Next
+        Assert.Equal(0, Run("", output, "3"))
+        Assert.Equal("", output)
     End Sub
 
     <Fact>
