@@ -5,15 +5,13 @@ Imports System.String
 Module Module1
 
     Function ProcessFile() As String
-        Dim retValue As String
         ' Reads the file named by fileName, which must be set first; the text is also kept in
         ' contents and sStart.
         contents = My.Computer.FileSystem.ReadAllText(fileName)
         sStart = contents
-        retValue = contents
         ' Blocks the calling thread for half a second before returning.
         System.Threading.Thread.Sleep(500)
-        Return retValue
+        Return contents
     End Function
 
     Function SentenceCase(ByVal stringToConvert As String) As String
